@@ -1515,20 +1515,20 @@ outloop:
         End Try
     End Sub
 
-    Private Sub optRows_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optRows_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optRows.CheckedChanged
         txtStartRow.Enabled = False
         txtEndRow.Enabled = False
         txtRows.Enabled = True
     End Sub
 
-    Private Sub optRowRange_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optRowRange_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optRowRange.CheckedChanged
         txtStartRow.Enabled = True
         txtEndRow.Enabled = True
         txtRows.Enabled = False
     End Sub
 
 
-    Private Sub cmbMobileNumbersCell_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbMobileNumbersCell_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbMobileNumbersCell.SelectedIndexChanged
         If (Not oApp Is Nothing) Then
             oApp.ActiveWorkbook.ActiveSheet.Columns(cmbMobileNumbersCell.Text).Select()
         End If
@@ -1629,30 +1629,6 @@ outloop:
                 msg_Text_Template(data1) = Mid(_splUserTemplates(data1), InStr(1, _splUserTemplates(data1), "|msg_name|") + 10, Len(_splUserTemplates(data1)))
 
             Next
-
-            Dim Msgs1() As String
-            Dim Senderids1() As String
-            Msgs1 = Split(SendSMSResponse, "|SenderIDs_Data|")
-            Senderids1 = Split(Msgs1(1), "|sid|")
-
-            For data1 = 0 To UBound(Senderids1) - 1
-
-                Combo_SenderID.Items.Add(Replace(Senderids1(data1), "|sid|", ""))
-
-            Next
-
-            'If there is only one senderid in db then select that into the list.
-            If (data1 = 1) Then
-
-                Combo_SenderID.SelectedIndex = 0
-            End If
-
-            'If senderids are present in the db.
-            If (data1 >= 1) Then
-
-                Combo_SenderID.Visible = True
-                SenderidFrame.Visible = True
-            End If
         End If
 
         'If it is a new account , don,t display sender id box and the disp_send_button
@@ -1828,11 +1804,11 @@ outloop:
     End Sub
 
     Private Sub combo_dd_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles combo_dd.SelectedIndexChanged
-        If (combo_year.Text <> "") And (combo_month.Text <> "") And (combo_dd.SelectedIndex = DatePart(DateInterval.Day, Now)) Then
+        If (combo_year.Text <> "") And (combo_month.Text <> "") And (combo_dd.SelectedIndex + 1 = DatePart(DateInterval.Day, Now)) Then
             'setting combo_Times to current time
             For intTime As Integer = 0 To combo_Times.Items.Count - 1
 
-                If CDate(combo_Times.Items(intTime)) > CDate(Format(Now, "hh:mm AM/PM")) Then
+                If CDate(combo_Times.Items(intTime)) > CDate(Format(Now, "hh:mm tt")) Then
                     combo_Times.SelectedIndex = intTime
                     Exit For
                 End If
@@ -1875,7 +1851,7 @@ outloop:
             Dim _dlgFrmLogin As New FrmLogin()
             _dlgFrmLogin.ShowDialog()
         End If
-        If combo_display_MsgNames.Items.Count < 0 Then
+        If combo_display_MsgNames.Items.Count < 1 Then
             GetUserTemplates()
         End If
 
@@ -1930,6 +1906,10 @@ outloop:
                 ' The list entry is removed only for that exact success text. The raw reply is
                 ' shown either way.
                 If ReturnedSMSUserTemplate = "Successfully Deleted!!!" Then
+                    ' The template's text goes too, so that the names after it keep their index
+                    ' alignment with msg_Text_Template.
+                    Dim intDeleted As Integer = combo_display_MsgNames.SelectedIndex
+                    If intDeleted >= 0 Then msg_Text_Template = msg_Text_Template.Where(Function(strText, i) i <> intDeleted).ToArray()
                     combo_display_MsgNames.Items.Remove(combo_display_MsgNames.SelectedItem)
                 End If
 
@@ -2010,7 +1990,8 @@ outloop:
 
     Private Sub combo_display_MsgNames_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles combo_display_MsgNames.SelectedIndexChanged
         ' Reads the text by the combo's index, relying on the index alignment with
-        ' msg_Text_Template.
+        ' msg_Text_Template. Removing the selected name leaves no selection (index -1).
+        If combo_display_MsgNames.SelectedIndex < 0 Then Exit Sub
         txtMsg1.Text = msg_Text_Template(combo_display_MsgNames.SelectedIndex)
         btn_DeleteMsg.Visible = True
     End Sub
