@@ -80,6 +80,7 @@ Public Class AddInDriver
                                Find(Of TextBox)(f, "txtUsername").Text = user
                                Find(Of TextBox)(f, "txtPasswd").Text = password
                                Find(Of Button)(f, "cmdLogin").PerformClick()
+                               If Not f.IsDisposed Then Find(Of Button)(f, "cmdCancel").PerformClick()
                            End Sub)
     End Sub
 
