@@ -63,13 +63,13 @@ Public Class HostWindow
     Public Sub New(ByVal app As Excel.Application, ByVal ribbon As RibbonBase, ByVal fileName As String)
         Me.app = app
         Me.fileName = fileName
-        Size = New Size(900, 600)
+        Size = New Size(1000, 600)
         Dim bar As New FlowLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True}
         For Each tab As RibbonTab In ribbon.Tabs
             bar.Controls.Add(New Label With {.Text = tab.Label, .AutoSize = True, .Font = New Font(Font, FontStyle.Bold), .Margin = New Padding(6, 24, 12, 0)})
             For Each group As RibbonGroup In tab.Groups
-                Dim box As New GroupBox With {.Text = group.Label, .AutoSize = True}
-                Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True}
+                Dim box As New GroupBox With {.Text = group.Label, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
+                Dim flow As New FlowLayoutPanel With {.Location = New Point(6, 18), .AutoSize = True, .WrapContents = False}
                 For Each item As RibbonControl In group.Items
                     AddControl(flow, item)
                 Next
@@ -130,6 +130,10 @@ Public Class HostWindow
         For Each pair In controlsShown
             pair.Key.Enabled = pair.Value.Enabled
         Next
+        ' Mono leaves the other windows disabled when a modal dialog disposes itself (as FrmLogin does),
+        ' where Windows enables them again once no modal dialog is left.
+        Dim forms As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
+        If Not forms.Any(Function(f) f.Modal AndAlso f.Visible) Then forms.ForEach(Sub(f) f.Enabled = True)
         Dim sheet As Excel.Worksheet = app.ActiveSheet
         If sheet Is shownSheet AndAlso sheet.Version = shownVersion Then Exit Sub
         shownSheet = sheet
