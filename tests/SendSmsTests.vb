@@ -129,23 +129,14 @@ Public Class SendSmsTests
             Send("Dear #B#")
             Dim job = addIn.Gateway.Schedules.Single()
             Assert.Equal("Next year", job.Name)
-            Assert.Equal(New DateTime(Now.Year + 1, Now.Month, 1, 10, 30, 0), New DateTime(job.DueAt.Ticks - job.DueAt.Ticks Mod TimeSpan.TicksPerMinute).AddMinutes(1), New MinuteComparer)
+            ' The form posts the whole minutes from now, so the gateway's moment may fall short by seconds.
+            Dim chosen As New DateTime(Now.Year + 1, Now.Month, 1, 10, 30, 0)
+            Assert.InRange(job.DueAt, chosen.AddMinutes(-1), chosen)
             Assert.Equal(2, job.Count)
             Assert.Empty(addIn.Gateway.Sent)
             Assert.Equal("2 تم جدولة الرسالة (الرسائل) النصية بنجاج – سيتم الخصم من الائتمان وقت إرسال الرسالة النصية!!!", addIn.Messages.Last())
         End Using
     End Sub
-
-    ''' <summary>Equal within a minute either way: the form posts whole minutes from now.</summary>
-    Private Class MinuteComparer
-        Implements IEqualityComparer(Of DateTime)
-        Public Overloads Function Equals(ByVal x As Date, ByVal y As Date) As Boolean Implements IEqualityComparer(Of Date).Equals
-            Return Math.Abs((x - y).TotalMinutes) <= 1
-        End Function
-        Public Overloads Function GetHashCode(ByVal obj As Date) As Integer Implements IEqualityComparer(Of Date).GetHashCode
-            Return 0
-        End Function
-    End Class
 
     <Fact>
     Public Sub PickingTodayMovesTheTimeToTheNextSlot()
