@@ -26,10 +26,10 @@ Public Class frmScheduler
             Dim records As List(Of String()) = ClsPostInfo.ReplyRecords(strResp)
             If records Is Nothing Then
                 MsgBox(ClsPostInfo.ReplyText(strResp, "حدث خطأ عند استرجاع المهام المجدولة"), MsgBoxStyle.Critical, "SelvaLia.com")
+                Exit Sub
             ElseIf records.Count = 0 Then
                 MsgBox("لا توجد مهام مجدولة", MsgBoxStyle.Information, "SelvaLia.com")
             End If
-            If records Is Nothing Then Exit Sub
 
             For Each fields As String() In records
                 Select Case fields(3)
