@@ -77,11 +77,11 @@ Public Class FrmSendSMS
                     _ExcelRowCnt = CLng((txtStartRow.Text))
                     _ExcelRowCntEnd = CLng(Val(txtEndRow.Text))
                 ElseIf optRows.Checked = True Then
-                    ' The end is the last listed row, not the largest. "2-19,27-35" gives a start
-                    ' of 2 and an end of 35.
+                    ' The end is the largest listed row, so that a list in any order is collected
+                    ' whole. "27-35,2-19" gives a start of 27 and an end of 35.
                     intExcelRows = Get_ExcelRows(Trim(txtRows.Text))
                     _ExcelRowCnt = intExcelRows(0)
-                    _ExcelRowCntEnd = intExcelRows(UBound(intExcelRows))
+                    _ExcelRowCntEnd = intExcelRows.Max()
 
                     If _ExcelRowCnt = 0 Then
                         txtRows.Focus()
@@ -107,8 +107,7 @@ Public Class FrmSendSMS
                                 ' SendUnicodeSMS re-reads the form and rows from scratch and does
                                 ' its own preview and posting. Nothing collected here is passed
                                 ' on.
-                                SendUnicodeSMS()
-                                ConfirmSend = True
+                                ConfirmSend = SendUnicodeSMS()
                             End If
                             Return ConfirmSend
                         End If
@@ -191,8 +190,7 @@ Public Class FrmSendSMS
                                         ' once per run.
                                         If ((IsUnicode_Cnt(strCurrentMessage) > 5) And (flag_unicodecheck = True)) Then
                                             If MessageBox.Show("جاري دراسة اللغة. ارسال الرسالة النصية على أية حال", "لغة الرسالة ", MessageBoxButtons.OKCancel, MessageBoxIcon.None, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.OK Then
-                                                SendUnicodeSMS()
-                                                ConfirmSend = True
+                                                ConfirmSend = SendUnicodeSMS()
                                                 Return ConfirmSend
                                             Else
                                                 If MessageBox.Show("جاري ارسال الرسالة باللغة الانجليزية. ارسال الرسالة النصية على أية حال", "رسالة نصية انجليزية", MessageBoxButtons.OKCancel, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.OK Then
@@ -634,7 +632,7 @@ SendMessage:
                 ElseIf optRows.Checked = True Then
                     intExcelRows = Get_ExcelRows(Trim(txtRows.Text))
                     _ExcelRowCnt = intExcelRows(0)
-                    _ExcelRowCntEnd = intExcelRows(UBound(intExcelRows))
+                    _ExcelRowCntEnd = intExcelRows.Max()
 
                     If _ExcelRowCnt = 0 Then
                         txtRows.Focus()
@@ -928,6 +926,7 @@ SendMessage1:
                             objProgressWin.Dispose()
                             ConfirmSend = True
                         Else
+                            ResultMsg = "تم إرسال صفر رسالة نصية"
                             ConfirmSend = True
                         End If
 
@@ -941,8 +940,9 @@ SendMessage1:
                 End With
             End If
         Catch objException As Exception
-            ' Errors here produce no message; the caller only sees False.
+            ' Shows the full exception text and returns False, as SendSMS does.
             Cursor = Cursors.Default
+            MsgBox(objException.ToString())
             ConfirmSend = False
         Finally
             objProgressWin.Dispose()
@@ -1449,7 +1449,7 @@ outloop:
         '..:Month initialize:..
         combo_year.SelectedIndex = 0
 
-        Dim year1 As DateTime = Convert.ToDateTime("1/1/2000")
+        Dim year1 As DateTime = New DateTime(2000, 1, 1)
 
         For i As Integer = 0 To 11
             Dim MonthOfYear As DateTime = year1.AddMonths(i)
@@ -1461,7 +1461,7 @@ outloop:
         '..:Fills combo_Time with time information:..
 
         Dim dtNow As DateTime = Now
-        Dim myDate1 As DateTime = Convert.ToDateTime("1/1/2000")
+        Dim myDate1 As DateTime = New DateTime(2000, 1, 1)
         Dim myTimes As String
         ' Five-minute steps from 12:00 AM to 11:55 PM, 288 entries in all.
         Do
@@ -1469,7 +1469,7 @@ outloop:
             myDate1 = myDate1.AddMinutes(5)
             combo_Times.Items.Add(myTimes)
 
-        Loop Until myTimes = "11:55 PM"
+        Loop Until myDate1.TimeOfDay = TimeSpan.Zero
 
         ' Picks the first slot at or after the current time. After 11:55 PM nothing is selected.
         For intTime As Integer = 0 To combo_Times.Items.Count - 1
@@ -1903,8 +1903,8 @@ outloop:
                         ReturnedMsg = ReturnedSMSUserTemplate
                 End Select
 
-                ' The list entry is removed only for that exact success text. The raw reply is
-                ' shown either way.
+                ' The list entry is removed only for that exact success text. The reply is shown
+                ' either way, a status code through its text.
                 If ReturnedSMSUserTemplate = "Successfully Deleted!!!" Then
                     ' The template's text goes too, so that the names after it keep their index
                     ' alignment with msg_Text_Template.
@@ -1913,7 +1913,7 @@ outloop:
                     combo_display_MsgNames.Items.Remove(combo_display_MsgNames.SelectedItem)
                 End If
 
-                MsgBox(ReturnedSMSUserTemplate, MsgBoxStyle.Information, "SelvaLia.com")
+                MsgBox(ReturnedMsg, MsgBoxStyle.Information, "SelvaLia.com")
 
 
             End If
@@ -1976,7 +1976,7 @@ outloop:
                 Case Else
                     ReturnedMsg = ReturnedSaveTemplate
             End Select
-            MsgBox(ReturnedSaveTemplate, MsgBoxStyle.Information, "SelvaLia.com")
+            MsgBox(ReturnedMsg, MsgBoxStyle.Information, "SelvaLia.com")
             txt_MsgName.Visible = False
             ' Written at Items.Count before Items.Add, so the new name and its text share an
             ' index. It is added locally whatever the server replied.

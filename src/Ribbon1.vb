@@ -26,6 +26,7 @@ Public Class Ribbon1
         Dim LoginFORM As New FrmLogin
         Try
             LoginFORM.ShowDialog()
+            LoginFORM.Dispose()
 
             ' The login form sets IsUserLoggedIn; the toolbar buttons change state only if it did.
             If IsUserLoggedIn Then
@@ -58,6 +59,7 @@ Public Class Ribbon1
         If Not IsUserLoggedIn Then
             Dim FrmLogin As New FrmLogin
             FrmLogin.ShowDialog()
+            If Not IsUserLoggedIn Then Exit Sub
         End If
 
         Try
@@ -85,6 +87,7 @@ Public Class Ribbon1
             ' the form closes.
             DR_Form.ExcelObj(oApp)
             DR_Form.ShowDialog()
+            DR_Form.Dispose()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -115,7 +118,7 @@ Public Class Ribbon1
             strPostData += "&passwd=" & System.Web.HttpUtility.UrlEncode(Trim(gstrSMSPasswd))
             Dim URL As String = ClsPostInfo.PostInfo("SMS_Excel_1/Get_Balance.asp", strPostData)
             If Mid(URL, 1, Len("<SELVALIA>")) <> "<SELVALIA>" _
-            And Right(URL, Len("</SELVALIA>")) <> "</SELVALIA>" Then
+            Or Right(URL, Len("</SELVALIA>")) <> "</SELVALIA>" Then
                 MsgBox("حدث خطأ عند استرجاع رصيد الرسائل النصية", MsgBoxStyle.Critical, "sms-gateway.example")
                 Exit Sub
             End If
@@ -135,7 +138,7 @@ Public Class Ribbon1
             Dim URL As String = ClsPostInfo.PostInfo("SMS_Excel_1/Get_Modes.asp", "")
 
             If Mid(URL, 1, Len("<SELVALIA>")) <> "<SELVALIA>" _
-            And Right(URL, Len("</SELVALIA>")) <> "</SELVALIA>" Then
+            Or Right(URL, Len("</SELVALIA>")) <> "</SELVALIA>" Then
                 MsgBox("حدث خطأ عند استرجاع طريقة التسليم", MsgBoxStyle.Critical, "sms-gateway.example")
                 Exit Sub
             End If
@@ -171,6 +174,10 @@ Public Class Ribbon1
             gstrSMSUserName = ""
             gstrSMSPasswd = ""
             IsUserLoggedIn = False
+            btnTbSendSms.Enabled = False
+            btnTbDr.Enabled = False
+            btnTbGetBalance.Enabled = False
+            btnTbModeSubmit.Enabled = False
             btnMbLogin.Enabled = True
             btnMbLogout.Enabled = False
             MsgBox("تم تسجيل الخروج بنجاح")

@@ -6,6 +6,10 @@ Public Class RibbonTests
             Assert.All(loginOnly, Sub(name) Assert.False(addIn.Button(name).Enabled, name))
             Assert.True(addIn.Button("btnTbProxySet").Enabled)
 
+            addIn.OnForm("FrmLogin", Sub(f) AddInDriver.Find(Of Button)(f, "cmdCancel").PerformClick())
+            addIn.Click("btnMbSendSms")
+            Assert.Null(AddInDriver.OpenForm("FrmSendSMS"))
+
             addIn.LogIn()
 
             Assert.All(loginOnly, Sub(name) Assert.True(addIn.Button(name).Enabled, name))

@@ -54,6 +54,11 @@ Public Class SendSmsTests
             Assert.Equal({"966501111111 Hi Ali", "966502222222 Hi Sara", "966505555555 Hi Lina"}, Texts(addIn))
 
             addIn.Gateway.Sent.Clear()
+            Ctl(Of TextBox)("txtRows").Text = "6,2"
+            Ctl(Of Button)("cmdSend").PerformClick()
+            Assert.Equal({"966505555555 Hi Lina", "966501111111 Hi Ali"}, Texts(addIn))
+
+            addIn.Gateway.Sent.Clear()
             Ctl(Of RadioButton)("SelectAllRadio").Checked = True
             Assert.True(Ctl(Of RadioButton)("optRowRange").Checked)
             Assert.True(Ctl(Of TextBox)("txtStartRow").Enabled)
@@ -141,6 +146,17 @@ Public Class SendSmsTests
     <Fact>
     Public Sub PickingTodayMovesTheTimeToTheNextSlot()
         Using addIn As New AddInDriver(Rows)
+            ' Under Saudi Arabic's calendar and day-period names the form opens with the same 288 times.
+            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ar-SA")
+            Dim testThread As Threading.Thread = Threading.Thread.CurrentThread
+            Using New Threading.Timer(Sub(state) testThread.Abort(), Nothing, 60000, Threading.Timeout.Infinite)
+                OpenSendForm(addIn)
+            End Using
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            Assert.Equal(288, Ctl(Of ComboBox)("combo_Times").Items.Count)
+            form.Dispose()
+
             OpenSendForm(addIn)
             Dim days As ComboBox = Ctl(Of ComboBox)("combo_dd")
             Dim times As ComboBox = Ctl(Of ComboBox)("combo_Times")
