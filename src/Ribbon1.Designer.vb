@@ -52,7 +52,7 @@ Partial Class Ribbon1
         Me.Separator2 = Me.Factory.CreateRibbonSeparator
         Me.btnMbModeSubmit = Me.Factory.CreateRibbonButton
         Me.btnMbProxySet = Me.Factory.CreateRibbonButton
-        Me.frmschduler = Me.Factory.CreateRibbonButton
+        Me.btnMbScheduler = Me.Factory.CreateRibbonButton
         Me.Separator3 = Me.Factory.CreateRibbonSeparator
         Me.btnMbIDemo = Me.Factory.CreateRibbonButton
         Me.Separator4 = Me.Factory.CreateRibbonSeparator
@@ -94,7 +94,7 @@ Partial Class Ribbon1
         Me.Menu1.Items.Add(Me.Separator2)
         Me.Menu1.Items.Add(Me.btnMbModeSubmit)
         Me.Menu1.Items.Add(Me.btnMbProxySet)
-        Me.Menu1.Items.Add(Me.frmschduler)
+        Me.Menu1.Items.Add(Me.btnMbScheduler)
         Me.Menu1.Items.Add(Me.Separator3)
         Me.Menu1.Items.Add(Me.btnMbIDemo)
         Me.Menu1.Items.Add(Me.Separator4)
@@ -147,11 +147,11 @@ Partial Class Ribbon1
         Me.btnMbProxySet.Name = "btnMbProxySet"
         Me.btnMbProxySet.ShowImage = True
         '
-        'frmschduler
+        'btnMbScheduler
         '
-        Me.frmschduler.Label = "المجدول"
-        Me.frmschduler.Name = "frmschduler"
-        Me.frmschduler.ShowImage = True
+        Me.btnMbScheduler.Label = "المجدول"
+        Me.btnMbScheduler.Name = "btnMbScheduler"
+        Me.btnMbScheduler.ShowImage = True
         '
         'Separator3
         '
@@ -257,6 +257,6 @@ Partial Class Ribbon1
     Friend WithEvents btnTbModeSubmit As Microsoft.Office.Tools.Ribbon.RibbonButton
     Friend WithEvents ButtonGroup1 As Microsoft.Office.Tools.Ribbon.RibbonButtonGroup
     Friend WithEvents btnTbProxySet As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents frmschduler As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnMbScheduler As Microsoft.Office.Tools.Ribbon.RibbonButton
 
 End Class

@@ -57,8 +57,8 @@ Public Class Ribbon1
             Exit Sub
         End If
         If Not IsUserLoggedIn Then
-            Dim FrmLogin As New FrmLogin
-            FrmLogin.ShowDialog()
+            Dim LoginFORM As New FrmLogin
+            LoginFORM.ShowDialog()
             If Not IsUserLoggedIn Then Exit Sub
         End If
 
@@ -95,7 +95,7 @@ Public Class Ribbon1
 
     Private Sub btnMbGetBalance_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnMbGetBalance.Click, btnTbGetBalance.Click
         Dim LoginFORM As New FrmLogin
-        Dim ClsPostInfo As New ClsPostInfo(gstrServer, gintPort)
+        Dim oClsPostInfo As New ClsPostInfo(gstrServer, gintPort)
         Try
             If Not IsUserLoggedIn Then
                 LoginFORM.ShowDialog()
@@ -116,37 +116,37 @@ Public Class Ribbon1
             ' The password is URL-encoded so that an "&" or "=" in it cannot split the form
             ' fields.
             strPostData += "&passwd=" & System.Web.HttpUtility.UrlEncode(Trim(gstrSMSPasswd))
-            Dim URL As String = ClsPostInfo.PostInfo("SMS_Excel_1/Get_Balance.asp", strPostData)
-            If Mid(URL, 1, Len("<SELVALIA>")) <> "<SELVALIA>" _
-            Or Right(URL, Len("</SELVALIA>")) <> "</SELVALIA>" Then
+            Dim strResp As String = oClsPostInfo.PostInfo("SMS_Excel_1/Get_Balance.asp", strPostData)
+            If Mid(strResp, 1, Len("<SELVALIA>")) <> "<SELVALIA>" _
+            Or Right(strResp, Len("</SELVALIA>")) <> "</SELVALIA>" Then
                 MsgBox("حدث خطأ عند استرجاع رصيد الرسائل النصية", MsgBoxStyle.Critical, "sms-gateway.example")
                 Exit Sub
             End If
             ' Both markers are stripped wherever they occur, so a reply of
             ' "<SELVALIA>150</SELVALIA>" shows as "150".
-            URL = Replace(URL, "<SELVALIA>", "")
-            URL = Replace(URL, "</SELVALIA>", "")
-            MsgBox("رصيدك الائتماني هو: " & URL, MsgBoxStyle.Information, "sms-gateway.example")
+            strResp = Replace(strResp, "<SELVALIA>", "")
+            strResp = Replace(strResp, "</SELVALIA>", "")
+            MsgBox("رصيدك الائتماني هو: " & strResp, MsgBoxStyle.Information, "sms-gateway.example")
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
     End Sub
 
     Private Sub btnMbModeSubmit_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnMbModeSubmit.Click, btnTbModeSubmit.Click
-        Dim ClsPostInfo As New ClsPostInfo(gstrServer, gintPort)
+        Dim oClsPostInfo As New ClsPostInfo(gstrServer, gintPort)
         Try
-            Dim URL As String = ClsPostInfo.PostInfo("SMS_Excel_1/Get_Modes.asp", "")
+            Dim strResp As String = oClsPostInfo.PostInfo("SMS_Excel_1/Get_Modes.asp", "")
 
-            If Mid(URL, 1, Len("<SELVALIA>")) <> "<SELVALIA>" _
-            Or Right(URL, Len("</SELVALIA>")) <> "</SELVALIA>" Then
+            If Mid(strResp, 1, Len("<SELVALIA>")) <> "<SELVALIA>" _
+            Or Right(strResp, Len("</SELVALIA>")) <> "</SELVALIA>" Then
                 MsgBox("حدث خطأ عند استرجاع طريقة التسليم", MsgBoxStyle.Critical, "sms-gateway.example")
                 Exit Sub
             End If
-            URL = Replace(URL, "<SELVALIA>", "")
-            URL = Replace(URL, "</SELVALIA>", "")
+            strResp = Replace(strResp, "<SELVALIA>", "")
+            strResp = Replace(strResp, "</SELVALIA>", "")
             ' The mode list is kept in the per-user VB settings store, overwriting any earlier
             ' download.
-            SaveSetting("SelvaLiaExcel", "STARTUP", "MODES", URL)
+            SaveSetting("SelvaLiaExcel", "STARTUP", "MODES", strResp)
             MsgBox("تم تحميل خيار الحصول على رسائل الوضعية", MsgBoxStyle.Information, "sms-gateway.example")
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -163,8 +163,7 @@ Public Class Ribbon1
     End Sub
 
     Private Sub btnMbIDemo_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnMbIDemo.Click
-        ' Window style 1 opens explorer normally with focus.
-        Call Shell("explorer http://www.sms-gateway.example/Excel_Demos/excel-demo.swf", 1)
+        Call Shell("explorer http://www.sms-gateway.example/Excel_Demos/excel-demo.swf", AppWinStyle.NormalFocus)
     End Sub
 
     Private Sub btnMbLogout_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnMbLogout.Click
@@ -186,10 +185,10 @@ Public Class Ribbon1
         End Try
     End Sub
 
-    Private Sub frmschduler_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles frmschduler.Click
-        Dim frmschduler As New frmScheduler
+    Private Sub btnMbScheduler_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnMbScheduler.Click
+        Dim SchedulerForm As New frmScheduler
         Try
-            frmschduler.Show()
+            SchedulerForm.Show()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try

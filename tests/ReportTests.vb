@@ -49,7 +49,7 @@ Public Class ReportTests
     Public Sub SchedulerListsTheJobsAndShowsTheOnesSent()
         Using addIn As New AddInDriver
             addIn.OnLogin("ahmed", "pass123")
-            addIn.Click("frmschduler")
+            addIn.Click("btnMbScheduler")
             Assert.Equal({"تم تسجيل الدخول بنجاح", "لا توجد مهام مجدولة"}, addIn.Messages)
             AddInDriver.OpenForm("frmScheduler").Dispose()
 
@@ -58,7 +58,7 @@ Public Class ReportTests
             For Each job In {"Morning&ScheduledAfterMinutes=30", "Evening&ScheduledAfterMinutes=90"}
                 poster.PostInfo("SMS_Excel_1/SaveSchedulerData_Excel.aspx", "mobilenumber=966501111111,966502222222&message=Hi&user=ahmed&passwd=pass123&tos=N&schedulerName=" & job)
             Next
-            addIn.Click("frmschduler")
+            addIn.Click("btnMbScheduler")
             Dim list As ListView = AddInDriver.Find(Of ListView)(AddInDriver.OpenForm("frmScheduler"), "lvwSchedulers")
             Dim rows = Function() list.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray()
             Assert.Equal({"Morning|" & started.AddMinutes(30).ToString("yyyy-MM-dd HH:mm") & "|2|بانتظار الإرسال",
