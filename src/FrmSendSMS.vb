@@ -45,8 +45,8 @@ Public Class FrmSendSMS
         Dim ConfirmSend As Boolean
         Dim intSmsCount As Integer
         Dim strBuildMsgFromCells As String = ""
+        Dim strCellDataList As New System.Text.StringBuilder("")
         Dim strMobileNumberList As New System.Text.StringBuilder("")
-        Dim strExceptionList As New System.Text.StringBuilder("")
         Dim strMsgList As String = ""
         Dim intExcelRows() As Long = Nothing
         Dim oClsPostInfo As New ClsPostInfo(gstrServer, gintPort)
@@ -54,8 +54,8 @@ Public Class FrmSendSMS
 
         ' Posted as tos: "N" normally, "FLASH" when the flash box is ticked.
         Dim strPassFlash As String = "N"
-        Dim mObjSenSender As String = Nothing
-        Dim FirstConflictingSMS1 As Integer = 0
+        Dim strSenderName As String = Nothing
+        Dim intRowClosed As Integer = 0
         Dim flag_unicodecheck As Boolean = True
 
         Try
@@ -125,13 +125,13 @@ Public Class FrmSendSMS
                         Dim i As Integer = 0
                         Dim chrPos As Integer = 1
                         Dim chrPosNext As Integer
-                        Dim intCol() As String = Nothing
+                        Dim strColNames() As String = Nothing
                         Dim l As Long = 1
                         Dim j As Byte
 
                         Cursor = Cursors.WaitCursor
 
-                        ' Placeholders are read in pairs of "#". "Dear #B#, due #C#" yields intCol
+                        ' Placeholders are read in pairs of "#". "Dear #B#, due #C#" yields strColNames
                         ' = {"B", "C"} and i = 2. Scanning resumes after each closing "#", so
                         ' "a#b#c#d" yields only "b", and a lone trailing "#" is ignored.
                         Do ' to seperate the column names to replace with the cell values, from text box message.
@@ -139,8 +139,8 @@ Public Class FrmSendSMS
                             If chrPos = 0 Then Exit Do
                             chrPosNext = InStr(chrPos + 1, strMsgText, "#")
                             If chrPosNext = 0 Then Exit Do
-                            ReDim Preserve intCol(i)
-                            intCol(i) = Mid(strMsgText, chrPos + 1, chrPosNext - chrPos - 1)
+                            ReDim Preserve strColNames(i)
+                            strColNames(i) = Mid(strMsgText, chrPos + 1, chrPosNext - chrPos - 1)
                             chrPos = chrPosNext + 1
                             i = i + 1
                         Loop
@@ -171,7 +171,7 @@ Public Class FrmSendSMS
                                 If i > 0 Then
 
 
-                                    For i = 0 To UBound(intCol)
+                                    For i = 0 To UBound(strColNames)
 
 
                                         ' Only messages with placeholders reach this test. A
@@ -181,7 +181,7 @@ Public Class FrmSendSMS
                                             GoTo outloop
                                         End If
 
-                                        strCurrentMessage = Replace(strCurrentMessage, "#" & intCol(i) & "#", .ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value)
+                                        strCurrentMessage = Replace(strCurrentMessage, "#" & strColNames(i) & "#", .ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value)
 
                                         ' Checked again after each substitution, because cell
                                         ' values can bring in non-Latin text the template lacked.
@@ -211,24 +211,24 @@ Public Class FrmSendSMS
                                         ' very first entry and from then on just marks that output
                                         ' has started.
                                         If strCurrMsg = "" Then
-                                            strCurrMsg = intCol(i) & Chr(1) & Replace(Replace(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), "")
-                                            strMobileNumberList.Append(intCol(i) & Chr(1) & Replace(Replace(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""))
-                                        ElseIf FirstConflictingSMS1 = 1 Then
-                                            ' FirstConflictingSMS1 = 1 means the previous row was
+                                            strCurrMsg = strColNames(i) & Chr(1) & Replace(Replace(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), "")
+                                            strCellDataList.Append(strColNames(i) & Chr(1) & Replace(Replace(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""))
+                                        ElseIf intRowClosed = 1 Then
+                                            ' intRowClosed = 1 means the previous row was
                                             ' just closed with Chr(127), so this entry opens the
                                             ' next row without a leading Chr(2).
-                                            strMobileNumberList.Append(intCol(i) & Chr(1) & Replace(Replace(Replace(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""), Chr(2), ""))
-                                            FirstConflictingSMS1 = 0
+                                            strCellDataList.Append(strColNames(i) & Chr(1) & Replace(Replace(Replace(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""), Chr(2), ""))
+                                            intRowClosed = 0
                                         Else
                                             ' Separator characters are stripped from cell values
                                             ' so they cannot split a record on the receiving side.
-                                            strMobileNumberList.Append(Chr(2) & intCol(i) & Chr(1) & Replace(Replace(Replace(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""), Chr(2), ""))
+                                            strCellDataList.Append(Chr(2) & strColNames(i) & Chr(1) & Replace(Replace(Replace(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""), Chr(2), ""))
                                         End If
                                     Next
 
                                     If strCurrMsg <> "" Then
-                                        strMobileNumberList.Append(Chr(127))
-                                        FirstConflictingSMS1 = 1
+                                        strCellDataList.Append(Chr(127))
+                                        intRowClosed = 1
                                     End If
 
                                 End If
@@ -238,10 +238,10 @@ Public Class FrmSendSMS
                                 If IsNumeric(.ActiveSheet.Range(strMobCell & _ExcelRowCnt).Value) Then
                                     ' Mobile cells are joined with commas and posted as
                                     ' mobilenumber. An empty list means nothing is posted.
-                                    If strExceptionList.ToString = "" Then
-                                        strExceptionList.Append(.ActiveSheet.Range(strMobCell & _ExcelRowCnt).Value)
+                                    If strMobileNumberList.ToString = "" Then
+                                        strMobileNumberList.Append(.ActiveSheet.Range(strMobCell & _ExcelRowCnt).Value)
                                     Else
-                                        strExceptionList.Append("," & _
+                                        strMobileNumberList.Append("," & _
                                         .ActiveSheet.Range(strMobCell & _ExcelRowCnt).Value)
                                     End If
                                 Else
@@ -249,7 +249,7 @@ Public Class FrmSendSMS
                                     If optRowRange.Checked = True Then
                                         If _ExcelRowCntEnd = 0 Then
                                             If i = 0 Then
-                                                If strExceptionList.ToString = "" Then
+                                                If strMobileNumberList.ToString = "" Then
                                                     MsgBox("رقم جوال غير صحيح في العمود ... " & _
                                                     strMobCell & _ExcelRowCnt, MsgBoxStyle.Critical, _
                                                     "SelvaLia.com")
@@ -271,12 +271,12 @@ Public Class FrmSendSMS
                                 ' Lists which of the characters [ { ^ } \ ~ € | ] occur in the
                                 ' row's message. Each occurrence then counts one extra toward the
                                 ' length.
-                                Dim ostrMsg As String = SplCharacters(strCurrentMessage, _
+                                Dim strFoundSplChars As String = SplCharacters(strCurrentMessage, _
                                 "[,{,^,},\,~,€,|,]")
 
                                 Dim _LenMsg As Integer
-                                If ostrMsg <> "" Then
-                                    _LenMsg = GetMessageLength(strCurrentMessage, ostrMsg)
+                                If strFoundSplChars <> "" Then
+                                    _LenMsg = GetMessageLength(strCurrentMessage, strFoundSplChars)
                                 Else
                                     _LenMsg = strCurrentMessage.Length
                                 End If
@@ -344,7 +344,7 @@ Public Class FrmSendSMS
 
                         Loop
 outloop:
-                        intCol = Nothing
+                        strColNames = Nothing
                         Dim objDisplay As New FrmDisplay
                         If chk_preview_send.Checked = True Then
                             If intSmsCount > 0 Then
@@ -381,14 +381,14 @@ SendMessage:
                         ' The arrays are cleared on both routes so a later run starts empty.
                         mnoArray = Nothing
 
-                        If strMobileNumberList.ToString.Length > 0 Then
+                        If strCellDataList.ToString.Length > 0 Then
 
                             ' Drops the final row terminator so the posted list has no trailing
                             ' empty record.
-                            If Mid(strMobileNumberList.ToString(), strMobileNumberList.ToString().Length) = Chr(127) Then
-                                strMsgList = Mid(strMobileNumberList.ToString(), 1, strMobileNumberList.ToString().Length - 1)
+                            If Mid(strCellDataList.ToString(), strCellDataList.ToString().Length) = Chr(127) Then
+                                strMsgList = Mid(strCellDataList.ToString(), 1, strCellDataList.ToString().Length - 1)
                             Else
-                                strMsgList = strMobileNumberList.ToString()
+                                strMsgList = strCellDataList.ToString()
                             End If
 
                         End If
@@ -399,7 +399,7 @@ SendMessage:
 
                         ' With no numbers collected nothing is posted, yet the run still reports
                         ' True after the zero-sent message.
-                        If CStr(strExceptionList.ToString()) <> "" Then
+                        If CStr(strMobileNumberList.ToString()) <> "" Then
                             Dim SendSMSResponse As String
                             Dim ResultMsg As String
 
@@ -407,14 +407,14 @@ SendMessage:
                             objselected_senderid = Combo_SenderID.SelectedIndex
 
                             If String.IsNullOrEmpty(objselected_senderid.ToString()) Then
-                                mObjSenSender = "SOLNEVAN"
+                                strSenderName = "SOLNEVAN"
                             End If
                             ' Only an item picked from the list counts. Text typed into the combo,
                             ' including the design-time text, leaves SelectedItem empty and the
                             ' fixed default sender is used.
-                            mObjSenSender = Combo_SenderID.SelectedItem
-                            If String.IsNullOrEmpty(mObjSenSender) Then
-                                mObjSenSender = "SOLNEVAN"
+                            strSenderName = Combo_SenderID.SelectedItem
+                            If String.IsNullOrEmpty(strSenderName) Then
+                                strSenderName = "SOLNEVAN"
                             End If
 
                             ' The body is form-encoded. The unsubstituted template goes in message
@@ -422,7 +422,7 @@ SendMessage:
                             ' used for checks and preview. ver=1.0 marks the plain path and 1.2
                             ' the Unicode one.
                             Dim strPostInfo As Object = "mobilenumber=" & _
-                                                CStr(strExceptionList.ToString())
+                                                CStr(strMobileNumberList.ToString())
                             strPostInfo = strPostInfo & "&message=" & _
                             System.Web.HttpUtility.UrlEncode(strMsgText)
                             strPostInfo = strPostInfo & "&MMCellData=" & _
@@ -432,7 +432,7 @@ SendMessage:
                             System.Web.HttpUtility.UrlEncode(Trim(gstrSMSPasswd))
                             strPostInfo = strPostInfo & "&ver=1.0"
                             strPostInfo = strPostInfo & "&sendername=" & _
-                                             System.Web.HttpUtility.UrlEncode(Trim(mObjSenSender))
+                                             System.Web.HttpUtility.UrlEncode(Trim(strSenderName))
                             strPostInfo = strPostInfo & "&tos=" & strPassFlash
 
                             If mblnMoreChars = True Then
@@ -469,7 +469,7 @@ SendMessage:
                                 ' The count of numbers is the comma-split length. 1,000 numbers
                                 ' have 999 commas and go to the standard endpoint; 1,001 or more
                                 ' go to the bulk endpoint.
-                                If CStr(strExceptionList.ToString()).Split(",").Length <= 1000 Then
+                                If CStr(strMobileNumberList.ToString()).Split(",").Length <= 1000 Then
                                     SendSMSResponse = oClsPostInfo.PostInfo _
                                     ("SMS_Excel_1/SaveExcelData_v2.asp", _
                                     strPostInfo)
@@ -593,12 +593,12 @@ SendMessage:
         Dim intSmsCount As Integer
         Dim ResultMsg As String
         Dim strBuildMsgFromCells As String = ""
+        Dim strCellDataList As String = ""
         Dim strMobileNumberList As String = ""
-        Dim strExceptionList As String = ""
         Dim intExcelRows() As Long = Nothing
         Dim oClsPostInfo As New ClsPostInfo(gstrServer, gintPort)
         Dim objProgressWin As New FrmDisplay
-        Dim mObjSenSender As String = Nothing
+        Dim strSenderName As String = Nothing
         ' "OL" is always posted as tos on this path; FLASH never is.
         Dim strPassFlash As String = "OL"
         Dim strMsg1 As String = Nothing
@@ -659,7 +659,7 @@ SendMessage:
                         Dim i As Integer = 0
                         Dim chrPos As Integer = 1
                         Dim chrPosNext As Integer
-                        Dim intCol() As String = Nothing
+                        Dim strColNames() As String = Nothing
                         Dim l As Long = 1
                         Dim j As Byte
 
@@ -670,8 +670,8 @@ SendMessage:
                             If chrPos = 0 Then Exit Do
                             chrPosNext = InStr(chrPos + 1, strMsgText, "#")
                             If chrPosNext = 0 Then Exit Do
-                            ReDim Preserve intCol(i)
-                            intCol(i) = Mid(strMsgText, chrPos + 1, chrPosNext - chrPos - 1)
+                            ReDim Preserve strColNames(i)
+                            strColNames(i) = Mid(strMsgText, chrPos + 1, chrPosNext - chrPos - 1)
                             chrPos = chrPosNext + 1
                             i = i + 1
                         Loop
@@ -702,7 +702,7 @@ SendMessage:
 
 
                                 If i > 0 Then
-                                    For i = 0 To UBound(intCol)
+                                    For i = 0 To UBound(strColNames)
 
 
                                         ' Same rule as the plain path: a row above _ExcelRowCntEnd
@@ -711,41 +711,41 @@ SendMessage:
                                             GoTo outloop1
                                         End If
 
-                                        strCurrentMessage = Replace(strMsg1, "#" & intCol(i) & "#", .ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value)
+                                        strCurrentMessage = Replace(strMsg1, "#" & strColNames(i) & "#", .ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value)
                                         strMsg1 = strCurrentMessage
-                                        If strMobileNumberList = "" Then
-                                            strMobileNumberList = conStringToHex(intCol(i)) & "G" & conStringToHex(CStr(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value))
+                                        If strCellDataList = "" Then
+                                            strCellDataList = conStringToHex(strColNames(i)) & "G" & conStringToHex(CStr(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value))
                                         Else
                                             ' A row starts fresh when the list ends in "I", which
                                             ' means the previous row has been closed. The entry is
                                             ' then added without a leading "H".
-                                            If Mid(strMobileNumberList, strMobileNumberList.Length) = "I" Then
-                                                strMobileNumberList = strMobileNumberList & conStringToHex(intCol(i)) & "G" & conStringToHex(CStr(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value))
+                                            If Mid(strCellDataList, strCellDataList.Length) = "I" Then
+                                                strCellDataList = strCellDataList & conStringToHex(strColNames(i)) & "G" & conStringToHex(CStr(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value))
                                             Else
-                                                strMobileNumberList = strMobileNumberList & "H" & conStringToHex(intCol(i)) & "G" & conStringToHex(CStr(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value))
+                                                strCellDataList = strCellDataList & "H" & conStringToHex(strColNames(i)) & "G" & conStringToHex(CStr(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value))
                                             End If
                                         End If
                                     Next
                                     strMsg1 = conStringToHex(strMsg1)
 
-                                    If strMobileNumberList <> "" Then
-                                        strMobileNumberList = strMobileNumberList & "I"
+                                    If strCellDataList <> "" Then
+                                        strCellDataList = strCellDataList & "I"
                                     End If
 
                                 End If
                                 intSmsCount = intSmsCount + 1
                                 If IsNumeric(.ActiveSheet.Range(strMobCell & _ExcelRowCnt).Value) Then
-                                    If strExceptionList = "" Then
-                                        strExceptionList = CStr(.ActiveSheet.Range(strMobCell & _ExcelRowCnt).Value)
+                                    If strMobileNumberList = "" Then
+                                        strMobileNumberList = CStr(.ActiveSheet.Range(strMobCell & _ExcelRowCnt).Value)
                                     Else
-                                        strExceptionList = strExceptionList & "," & .ActiveSheet.Range(strMobCell & _ExcelRowCnt).Value
+                                        strMobileNumberList = strMobileNumberList & "," & .ActiveSheet.Range(strMobCell & _ExcelRowCnt).Value
                                     End If
                                 Else
 
                                     If optRowRange.Checked = True Then
                                         If _ExcelRowCntEnd = 0 Then
                                             If i = 0 Then
-                                                If strExceptionList = "" Then
+                                                If strMobileNumberList = "" Then
                                                     MsgBox("رقم جوال غير صحيح في العمود ... " & strMobCell & _ExcelRowCnt, MsgBoxStyle.Critical, "SelvaLia.com")
                                                 End If
                                                 Exit Do
@@ -796,7 +796,7 @@ SendMessage:
 
                         Loop
 outloop1:
-                        intCol = Nothing
+                        strColNames = Nothing
                         Dim objDisplay As New FrmDisplay
                         If chk_preview_send.Checked = True Then
                             If intSmsCount > 0 Then
@@ -829,14 +829,14 @@ SendMessage1:
 
                         ' Removes the final row terminator "I", matching the Chr(127) trim on the
                         ' plain path.
-                        If Len(strMobileNumberList) > 0 AndAlso Mid(strMobileNumberList, strMobileNumberList.Length) = "I" Then
-                            strMobileNumberList = Mid(strMobileNumberList, 1, Len(strMobileNumberList) - 1)
+                        If Len(strCellDataList) > 0 AndAlso Mid(strCellDataList, strCellDataList.Length) = "I" Then
+                            strCellDataList = Mid(strCellDataList, 1, Len(strCellDataList) - 1)
                         End If
 
                         objProgressWin.Label1.Text = "برجاء الانتظار – جاري ارسال رسائل نصية " & CStr(intSmsCount)
                         Application.DoEvents()
 
-                        If strExceptionList <> "" Then
+                        If strMobileNumberList <> "" Then
                             Dim SendSMSResponse As String
                             Dim strPostInfo As Object
 
@@ -845,21 +845,21 @@ SendMessage1:
                             Selected_senderid = Combo_SenderID.SelectedIndex
 
                             If String.IsNullOrEmpty(Selected_senderid.ToString()) Then
-                                mObjSenSender = "SOLNEVAN"
+                                strSenderName = "SOLNEVAN"
                             End If
-                            mObjSenSender = Combo_SenderID.SelectedItem
-                            If String.IsNullOrEmpty(mObjSenSender) Then
-                                mObjSenSender = "SOLNEVAN"
+                            strSenderName = Combo_SenderID.SelectedItem
+                            If String.IsNullOrEmpty(strSenderName) Then
+                                strSenderName = "SOLNEVAN"
                             End If
 
-                            strPostInfo = "mobilenumber=" & CStr(strExceptionList)
+                            strPostInfo = "mobilenumber=" & CStr(strMobileNumberList)
                             strPostInfo = strPostInfo & "&message=" & HttpUtility.UrlEncode(conStringToHex(strMsgText))
-                            strPostInfo = strPostInfo & "&MMCellData=" & HttpUtility.UrlEncode(strMobileNumberList)
+                            strPostInfo = strPostInfo & "&MMCellData=" & HttpUtility.UrlEncode(strCellDataList)
                             strPostInfo = strPostInfo & "&user=" & HttpUtility.UrlEncode(Trim(gstrSMSUserName))
                             strPostInfo = strPostInfo & "&passwd=" & HttpUtility.UrlEncode(Trim(gstrSMSPasswd))
                             strPostInfo = strPostInfo & "&ver=1.2"
                             ' POST UNICODE MESSAGE INFORMATION
-                            strPostInfo = strPostInfo & "&sendername=" & System.Web.HttpUtility.UrlEncode(Trim(mObjSenSender))
+                            strPostInfo = strPostInfo & "&sendername=" & System.Web.HttpUtility.UrlEncode(Trim(strSenderName))
                             strPostInfo = strPostInfo & "&tos=" & strPassFlash
 
                             If chkSetScheduler.Checked = True Then
@@ -883,7 +883,7 @@ SendMessage1:
 
                                 ' Same 1,000-number split as the plain path. Above it the same
                                 ' bulk endpoint is used.
-                                If CStr(strExceptionList).Split(",").Length <= 1000 Then
+                                If CStr(strMobileNumberList).Split(",").Length <= 1000 Then
                                     SendSMSResponse = oClsPostInfo.PostInfo("SMS_Excel_1/Save_UnicodeExcelData_v1.asp", strPostInfo)
                                 Else
                                     SendSMSResponse = oClsPostInfo.PostInfo("SMS_Excel_1/SaveBulkSMS.aspx", strPostInfo)
@@ -1012,7 +1012,7 @@ SendMessage1:
                         Dim i As Integer = 0
                         Dim chrPos As Integer = 1
                         Dim chrPosNext As Integer
-                        Dim intCol() As String = Nothing
+                        Dim strColNames() As String = Nothing
                         Dim l As Long = 1
                         Dim j As Byte
                         Cursor = Cursors.WaitCursor
@@ -1022,8 +1022,8 @@ SendMessage1:
                             If chrPos = 0 Then Exit Do
                             chrPosNext = InStr(chrPos + 1, strMsgText, "#")
                             If chrPosNext = 0 Then Exit Do
-                            ReDim Preserve intCol(i)
-                            intCol(i) = Mid(strMsgText, chrPos + 1, chrPosNext - chrPos - 1)
+                            ReDim Preserve strColNames(i)
+                            strColNames(i) = Mid(strMsgText, chrPos + 1, chrPosNext - chrPos - 1)
                             chrPos = chrPosNext + 1
                             i = i + 1
                         Loop
@@ -1039,19 +1039,19 @@ SendMessage1:
                             strCurrentMessage = strMsgText
 
                             If i > 0 Then
-                                For i = 0 To UBound(intCol)
+                                For i = 0 To UBound(strColNames)
                                     If (_ExcelRowCnt > _ExcelRowCntEnd) Then
                                         GoTo outloop
                                     End If
 
-                                    strCurrentMessage = Replace(strCurrentMessage, "#" & intCol(i) & "#", .ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value)
+                                    strCurrentMessage = Replace(strCurrentMessage, "#" & strColNames(i) & "#", .ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value)
                                     If strCurrMsg = "" Then
-                                        strCurrMsg = intCol(i) & Chr(1) & Replace(Replace(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), "")
+                                        strCurrMsg = strColNames(i) & Chr(1) & Replace(Replace(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), "")
                                     Else
                                         If Mid(strCurrMsg, strCurrMsg.Length) = Chr(127) Then
-                                            strCurrMsg = strCurrMsg & intCol(i) & Chr(1) & Replace(Replace(Replace(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""), Chr(2), "")
+                                            strCurrMsg = strCurrMsg & strColNames(i) & Chr(1) & Replace(Replace(Replace(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""), Chr(2), "")
                                         Else
-                                            strCurrMsg = strCurrMsg & Chr(2) & intCol(i) & Chr(1) & Replace(Replace(Replace(.ActiveSheet.Range(intCol(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""), Chr(2), "")
+                                            strCurrMsg = strCurrMsg & Chr(2) & strColNames(i) & Chr(1) & Replace(Replace(Replace(.ActiveSheet.Range(strColNames(i) & _ExcelRowCnt).Value, Chr(1), ""), Chr(127), ""), Chr(2), "")
                                         End If
                                     End If
                                 Next
@@ -1129,7 +1129,7 @@ SendMessage1:
 
                         Loop
 outloop:
-                        intCol = Nothing
+                        strColNames = Nothing
                         If strCurrMsg.Length > 0 AndAlso Mid(strCurrMsg, strCurrMsg.Length) = Chr(127) Then
                             strCurrMsg = Mid(strCurrMsg, 1, Len(strCurrMsg) - 1)
                         End If
@@ -1844,7 +1844,7 @@ outloop:
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Disp_send_btn.Click
+    Private Sub Disp_send_btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Disp_send_btn.Click
 
         If Not IsUserLoggedIn Then
 
