@@ -44,7 +44,6 @@ Public Class FrmSendSMS
         Dim _ExcelRowCntEnd As Long
         Dim ConfirmSend As Boolean
         Dim intSmsCount As Integer
-        Dim strBuildMsgFromCells As String = ""
         Dim strCellDataList As New System.Text.StringBuilder("")
         Dim strMobileNumberList As New System.Text.StringBuilder("")
         Dim strMsgList As String = ""
@@ -74,7 +73,7 @@ Public Class FrmSendSMS
                 If FlashCheckBox.Checked = True Then strPassFlash = "FLASH"
 
                 If optRowRange.Checked = True Then
-                    _ExcelRowCnt = CLng((txtStartRow.Text))
+                    _ExcelRowCnt = CLng(txtStartRow.Text)
                     _ExcelRowCntEnd = CLng(Val(txtEndRow.Text))
                 ElseIf optRows.Checked = True Then
                     ' The end is the largest listed row, so that a list in any order is collected
@@ -345,7 +344,6 @@ Public Class FrmSendSMS
                         Loop
 outloop:
                         strColNames = Nothing
-                        Dim objDisplay As New FrmDisplay
                         If chk_preview_send.Checked = True Then
                             If intSmsCount > 0 Then
 
@@ -363,7 +361,6 @@ outloop:
                                         msgarray = Nothing
                                         mnoArray = Nothing
                                         .Dispose()
-                                        objDisplay.Dispose()
                                         Exit Function
 
                                     End If
@@ -371,7 +368,6 @@ outloop:
                             Else
                                 MsgBox("لا يوجد رقم جوال في نطاق محدد.", MsgBoxStyle.Information, "www.selvalia.com")
                                 intExcelRows = Nothing
-                                objDisplay.Dispose()
                                 Exit Function
                             End If
                         End If
@@ -399,16 +395,10 @@ SendMessage:
 
                         ' With no numbers collected nothing is posted, yet the run still reports
                         ' True after the zero-sent message.
-                        If CStr(strMobileNumberList.ToString()) <> "" Then
+                        If strMobileNumberList.ToString() <> "" Then
                             Dim SendSMSResponse As String
                             Dim ResultMsg As String
 
-                            Dim objselected_senderid As Integer
-                            objselected_senderid = Combo_SenderID.SelectedIndex
-
-                            If String.IsNullOrEmpty(objselected_senderid.ToString()) Then
-                                strSenderName = "SOLNEVAN"
-                            End If
                             ' Only an item picked from the list counts. Text typed into the combo,
                             ' including the design-time text, leaves SelectedItem empty and the
                             ' fixed default sender is used.
@@ -421,8 +411,8 @@ SendMessage:
                             ' and the per-row values in MMCellData; the substituted text is only
                             ' used for checks and preview. ver=1.0 marks the plain path and 1.2
                             ' the Unicode one.
-                            Dim strPostInfo As Object = "mobilenumber=" & _
-                                                CStr(strMobileNumberList.ToString())
+                            Dim strPostInfo As String = "mobilenumber=" & _
+                                                strMobileNumberList.ToString()
                             strPostInfo = strPostInfo & "&message=" & _
                             System.Web.HttpUtility.UrlEncode(strMsgText)
                             strPostInfo = strPostInfo & "&MMCellData=" & _
@@ -469,7 +459,7 @@ SendMessage:
                                 ' The count of numbers is the comma-split length. 1,000 numbers
                                 ' have 999 commas and go to the standard endpoint; 1,001 or more
                                 ' go to the bulk endpoint.
-                                If CStr(strMobileNumberList.ToString()).Split(",").Length <= 1000 Then
+                                If strMobileNumberList.ToString().Split(",").Length <= 1000 Then
                                     SendSMSResponse = oClsPostInfo.PostInfo _
                                     ("SMS_Excel_1/SaveExcelData_v2.asp", _
                                     strPostInfo)
@@ -592,7 +582,6 @@ SendMessage:
         Dim ConfirmSend As Boolean
         Dim intSmsCount As Integer
         Dim ResultMsg As String
-        Dim strBuildMsgFromCells As String = ""
         Dim strCellDataList As String = ""
         Dim strMobileNumberList As String = ""
         Dim intExcelRows() As Long = Nothing
@@ -627,7 +616,7 @@ SendMessage:
                 ConfirmSend = False
 
                 If optRowRange.Checked = True Then
-                    _ExcelRowCnt = CLng((txtStartRow.Text))
+                    _ExcelRowCnt = CLng(txtStartRow.Text)
                     _ExcelRowCntEnd = CLng(Val(txtEndRow.Text))
                 ElseIf optRows.Checked = True Then
                     intExcelRows = Get_ExcelRows(Trim(txtRows.Text))
@@ -797,7 +786,6 @@ SendMessage:
                         Loop
 outloop1:
                         strColNames = Nothing
-                        Dim objDisplay As New FrmDisplay
                         If chk_preview_send.Checked = True Then
                             If intSmsCount > 0 Then
                                 ContinueFromPreview = False
@@ -811,7 +799,6 @@ outloop1:
                                         msgarray = Nothing
                                         mnoArray = Nothing
                                         .Dispose()
-                                        objDisplay.Dispose()
                                         Exit Function
 
                                     End If
@@ -819,7 +806,6 @@ outloop1:
                             Else
                                 MsgBox("لا يوجد رقم جوال في نطاق محدد.", MsgBoxStyle.Information, "www.selvalia.com")
                                 intExcelRows = Nothing
-                                objDisplay.Dispose()
                                 Exit Function
                             End If
                         End If
@@ -838,21 +824,13 @@ SendMessage1:
 
                         If strMobileNumberList <> "" Then
                             Dim SendSMSResponse As String
-                            Dim strPostInfo As Object
-
-                            Dim Selected_senderid As Integer
-
-                            Selected_senderid = Combo_SenderID.SelectedIndex
-
-                            If String.IsNullOrEmpty(Selected_senderid.ToString()) Then
-                                strSenderName = "SOLNEVAN"
-                            End If
+                            Dim strPostInfo As String
                             strSenderName = Combo_SenderID.SelectedItem
                             If String.IsNullOrEmpty(strSenderName) Then
                                 strSenderName = "SOLNEVAN"
                             End If
 
-                            strPostInfo = "mobilenumber=" & CStr(strMobileNumberList)
+                            strPostInfo = "mobilenumber=" & strMobileNumberList
                             strPostInfo = strPostInfo & "&message=" & HttpUtility.UrlEncode(conStringToHex(strMsgText))
                             strPostInfo = strPostInfo & "&MMCellData=" & HttpUtility.UrlEncode(strCellDataList)
                             strPostInfo = strPostInfo & "&user=" & HttpUtility.UrlEncode(Trim(gstrSMSUserName))
@@ -883,7 +861,7 @@ SendMessage1:
 
                                 ' Same 1,000-number split as the plain path. Above it the same
                                 ' bulk endpoint is used.
-                                If CStr(strMobileNumberList).Split(",").Length <= 1000 Then
+                                If strMobileNumberList.Split(",").Length <= 1000 Then
                                     SendSMSResponse = oClsPostInfo.PostInfo("SMS_Excel_1/Save_UnicodeExcelData_v1.asp", strPostInfo)
                                 Else
                                     SendSMSResponse = oClsPostInfo.PostInfo("SMS_Excel_1/SaveBulkSMS.aspx", strPostInfo)
@@ -955,7 +933,6 @@ SendMessage1:
         Dim _ExcelRowCnt As Long
         Dim _ExcelRowCntEnd As Long
         Dim ConfirmSend As Boolean
-        Dim strBuildMsgFromCells As String = ""
         Dim strMobileNumberList As String = ""
         Dim strCurrMsg As String = ""
         Dim intExcelRows() As Long = Nothing
@@ -976,7 +953,7 @@ SendMessage1:
 
                 If optRowRange.Checked = True Then
 
-                    _ExcelRowCnt = CLng((txtStartRow.Text))
+                    _ExcelRowCnt = CLng(txtStartRow.Text)
                     _ExcelRowCntEnd = CLng(Val(txtEndRow.Text))
                 ElseIf optRows.Checked = True Then
 
@@ -1136,7 +1113,7 @@ outloop:
 
                         If strMobileNumberList <> "" Then
                             Dim SendSMSResponse As String
-                            Dim strPostInfo As Object = "mobilenumber=" & CStr(strMobileNumberList)
+                            Dim strPostInfo As String = "mobilenumber=" & strMobileNumberList
 
                             strPostInfo = strPostInfo & "&message=" & HttpUtility.UrlEncode(conStringToHex(strMsgText))
                             strPostInfo = strPostInfo & "&MMCellData=" & HttpUtility.UrlEncode(conStringToHex(strCurrMsg))
@@ -1359,13 +1336,13 @@ outloop:
                 ' Whole minutes from now to the chosen moment, for example 23 when 10:30 is picked
                 ' at 10:07. Only this offset is posted, so the moment depends on the local clock
                 ' being right.
-                ScheduledAfterMinutes = DateDiff("n", Now(), CDate(combo_month.Text & "/" & combo_dd.Text & "/" & combo_year.Text & " " & combo_Times.Text))
+                ScheduledAfterMinutes = DateDiff(DateInterval.Minute, Now(), CDate(combo_month.Text & "/" & combo_dd.Text & "/" & combo_year.Text & " " & combo_Times.Text))
 
                 ' Rebuilt from the offset, so the confirmation shows exactly what will be posted.
-                Dim strScheduledDate_ As String = DateAdd("n", CInt(ScheduledAfterMinutes), Now()).ToString("dddd dd MMM yyyy" & Chr(32) & "hh:mm tt")
+                Dim strScheduledDate As String = DateAdd(DateInterval.Minute, CInt(ScheduledAfterMinutes), Now()).ToString("dddd dd MMM yyyy hh:mm tt")
 
                 If MsgBox("هل أنت متأكد أنك تريد ضبط المجدول على وضعية تشغيل " & vbLf & "'" & _
-                strScheduledDate_ & "'" _
+                strScheduledDate & "'" _
                 , MsgBoxStyle.Information Or MsgBoxStyle.YesNo, _
                 "www.selvalia.com") = MsgBoxResult.No Then Exit Sub
 
@@ -1456,8 +1433,7 @@ outloop:
             combo_month.Items.Add(MonthOfYear.ToString("MMMM"))
         Next
 
-        Dim myDateTime As DateTime = Convert.ToDateTime(Now)
-        combo_month.SelectedItem = myDateTime.ToString("MMMM")
+        combo_month.SelectedItem = Now.ToString("MMMM")
         '..:Fills combo_Time with time information:..
 
         Dim dtNow As DateTime = Now
@@ -1601,7 +1577,7 @@ outloop:
     ''' template, hence Length - 2. Example: "N1|msg_name|T1|msg_text||SenderIDs_Data|S1|sid|"
     ''' yields one template, N1 with text T1.
     ''' </summary>
-    Private Function GetUserTemplates()
+    Private Sub GetUserTemplates()
 
         Dim oClsPostInfo As New ClsPostInfo(gstrServer, gintPort)
         Dim data1 As Integer
@@ -1695,14 +1671,14 @@ outloop:
         SaveMsgBtn.Visible = False
         txt_MsgName.Visible = False
 
-    End Function
+    End Sub
     Private Sub SaveMsgChkBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMsgChkBox.CheckedChanged
         If Not IsUserLoggedIn Then
 
             Dim _dlgFrmLogin As New FrmLogin()
             _dlgFrmLogin.ShowDialog()
         End If
-        If SaveMsgChkBox.Checked = "true" Then
+        If SaveMsgChkBox.Checked = True Then
             txt_MsgName.Visible = True
             SaveMsgBtn.Visible = True
 
