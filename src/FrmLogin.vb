@@ -4,7 +4,7 @@ Public Class FrmLogin
 
     Private Sub cmdLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLogin.Click
 
-        Dim lobjSender As New ClsPostInfo(gstrServer, CStr(DralaRix.gintPort))
+        Dim lobjSender As New ClsPostInfo(gstrServer, DralaRix.gintPort)
         Dim strMsg As String
         Dim strPostInfo As String
         Dim strResp As String
@@ -84,7 +84,7 @@ Public Class FrmLogin
 
     End Sub
 
-    Private Sub cmdCancel_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Me.Dispose()
     End Sub
 
