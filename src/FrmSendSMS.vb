@@ -1,7 +1,5 @@
-Imports System.Text
 Imports System.Web
 Imports Microsoft.Office.Interop
-Imports Microsoft.VisualStudio.Tools.Applications.Runtime
 ''' <summary>
 ''' Sends SMS to mobile numbers in one column of the active worksheet. Message text may carry #COL#
 ''' placeholders filled per row. oApp must be set through ExcelObj before any send.
