@@ -1586,13 +1586,13 @@ outloop:
         strPostInfo = strPostInfo & "&passwd=" & System.Web.HttpUtility.UrlEncode(Trim(gstrSMSPasswd))
         strPostInfo = strPostInfo & "&ver=1.3"
 
-        Dim SendSMSResponse As String = oClsPostInfo.PostInfo("SMS_Excel_1/SaveUserMessageExcel07.asp", strPostInfo)
+        Dim ReturnedUserTemplates As String = oClsPostInfo.PostInfo("SMS_Excel_1/SaveUserMessageExcel07.asp", strPostInfo)
 
         Dim _splUserTemplates() As String
-        If InStr(1, SendSMSResponse, "|msg_text|") <> 0 Then
+        If InStr(1, ReturnedUserTemplates, "|msg_text|") <> 0 Then
 
 
-            _splUserTemplates = Split(SendSMSResponse, "|msg_text|")
+            _splUserTemplates = Split(ReturnedUserTemplates, "|msg_text|")
 
 
             For data1 = 0 To _splUserTemplates.Length - 2
@@ -1606,12 +1606,12 @@ outloop:
         End If
 
         'If it is a new account , don,t display sender id box and the disp_send_button
-        If InStr(1, SendSMSResponse, "|SenderIDs_Data|") <> 0 Then
+        If InStr(1, ReturnedUserTemplates, "|SenderIDs_Data|") <> 0 Then
 
 
             Dim Msgs1() As String
             Dim Senderids1() As String
-            Msgs1 = Split(SendSMSResponse, "|SenderIDs_Data|")
+            Msgs1 = Split(ReturnedUserTemplates, "|SenderIDs_Data|")
             ' Splitting "S1|sid|S2|sid|" on |sid| gives S1, S2 and an empty tail. UBound - 1 skips
             ' the empty tail, and data1 ends equal to the number of IDs, here 2.
             Senderids1 = Split(Msgs1(1), "|sid|")
@@ -1642,7 +1642,7 @@ outloop:
 
         Else
 
-            Select Case SendSMSResponse
+            Select Case ReturnedUserTemplates
                 Case "000"
                     ReturnedMsg = " تم إرسال الرسالة النصية"
                 Case "001"
@@ -1659,7 +1659,7 @@ outloop:
                 Case ""
                     ReturnedMsg = "رجاء التحقق من اتصالك بالانترنت ومراجعة اعدادات البروكسي (الوكيل)"
                 Case Else
-                    ReturnedMsg = SendSMSResponse
+                    ReturnedMsg = ReturnedUserTemplates
             End Select
 
         End If
